@@ -4,9 +4,7 @@
 set -eu
 cd "$(dirname "$0")"
 dotnet build tests/SOPLogData.Tests.vbproj -nologo -v q
-packages=$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //')
 rc=0
-xvfb-run -a mono "$packages/nunit.consolerunner/3.22.0/tools/nunit3-console.exe" \
-  tests/bin/Debug/net48/SOPLogData.Tests.dll --inprocess --noheader --work=tests/bin || rc=$?
+xvfb-run -a mono tests/bin/Debug/net48/SOPLogData.Tests.exe --noheader --work=tests/bin || rc=$?
 sed -n 's/.*<test-run [^>]* passed="\([0-9]*\)" failed="\([0-9]*\)".*/\1 passed, \2 failed/p' tests/bin/TestResult.xml
 exit $rc

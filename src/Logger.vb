@@ -181,7 +181,7 @@ Public Class Logger
 
         Private Function SendLogData(ByVal logData As LogData) As ResponseCodes
             Try
-                Dim url As String = "https://logservice.example/api/SOPLog"
+                Dim url As String = My.Settings.LogServiceUrl
                 Dim strData As String = JsonConvert.SerializeObject(logData)
                 Dim data As Byte() = System.Text.Encoding.UTF8.GetBytes(strData)
 

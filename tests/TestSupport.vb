@@ -10,6 +10,11 @@ Imports NUnit.Framework
 ''' the working directory under Mono.
 ''' </summary>
 Public MustInherit Class InTempFolder
+    ' The public folder that the code names: under Mono one folder name in the working directory.
+    Protected Const PublicFolder As String = "c:\users\public\second opinion\"
+    ' The prefix that tests/App.config points LogServiceUrl at.
+    Protected Const ServicePrefix As String = "http://127.0.0.1:8765/"
+    Protected Shared ReadOnly SampleSite As String = Path.Combine(TestContext.CurrentContext.TestDirectory, "site")
     Private home As String
     Protected folder As String
 
@@ -19,6 +24,16 @@ Public MustInherit Class InTempFolder
         folder = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(folder)
         Environment.CurrentDirectory = folder
+    End Sub
+
+    ''' <summary>
+    ''' Points settings.ini in the public folder at the database folder given and the sample
+    ''' site's documents, beside the sample site's version.ini.
+    ''' </summary>
+    Protected Shared Sub UseSite(ByVal databasePath As String)
+        Directory.CreateDirectory(PublicFolder)
+        File.Copy(Path.Combine(SampleSite, "version.ini"), PublicFolder & "/version.ini", True)
+        File.WriteAllText(PublicFolder & "/settings.ini", "[Locations]" & vbCrLf & "DatabasePath=" & databasePath & vbCrLf & "DocumentPath=" & SampleSite & vbCrLf)
     End Sub
 
     <TearDown>

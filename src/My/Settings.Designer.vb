@@ -43,6 +43,15 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://logservice.example/api/SOPLog")>  _
+        Public ReadOnly Property LogServiceUrl() As String
+            Get
+                Return CType(Me("LogServiceUrl"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
