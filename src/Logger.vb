@@ -388,6 +388,7 @@ Public Class Logger
             Try
                 Dim ld As LogData = GetLogData()
                 Dim rv As ResponseCodes = SendLogData(ld)
+                ShowSupportAgreement(rv, ld)
                 Return rv
             Catch ex As Exception
                 Return ResponseCodes.HasError
