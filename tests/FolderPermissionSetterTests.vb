@@ -1,0 +1,22 @@
+Imports System.IO
+Imports NUnit.Framework
+
+Public Class FolderPermissionSetterTests
+    Inherits InTempFolder
+
+    <Test>
+    Public Sub SetPermissionsReportsItsOutcomeAndReturnsZero()
+        ' Under Mono the program folder is one folder name in the working directory, and Windows
+        ' ACLs are not supported there, so the code reports its own error line.
+        Directory.CreateDirectory("C:\Program Files (x86)\Second Opinion")
+        Dim printed As New StringWriter
+        Dim console As TextWriter = System.Console.Out
+        System.Console.SetOut(printed)
+        Try
+            Assert.AreEqual(0, FolderPermissionSetter.SetPermissions())
+        Finally
+            System.Console.SetOut(console)
+        End Try
+        Assert.That(printed.ToString(), NUnit.Framework.Does.StartWith("Permissions set successfully.").Or.StartWith("Error setting permissions: "))
+    End Sub
+End Class
