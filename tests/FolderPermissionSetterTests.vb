@@ -6,9 +6,7 @@ Public Class FolderPermissionSetterTests
 
     <Test>
     Public Sub SetPermissionsReportsItsOutcomeAndReturnsZero()
-        ' Under Mono the program folder is one folder name in the working directory, and Windows
-        ' ACLs are not supported there, so the code reports its own error line.
-        Directory.CreateDirectory("C:\Program Files (x86)\Second Opinion")
+        ' Windows ACLs are not supported under Mono, so there the code reports its own error line.
         Dim printed As New StringWriter
         Dim console As TextWriter = System.Console.Out
         System.Console.SetOut(printed)
