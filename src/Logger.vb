@@ -402,7 +402,7 @@ Public Class Logger
         Public Class LogData
             Public Property DatagroupID As String
             Public Property Sites As String
-            Public Property Version As Integer
+            Public Property Version As String
             Public Property DBPath As String
             Public Property DOCPath As String
             Public Property ActiveDocCount As Integer

@@ -25,6 +25,17 @@ Public Class LoggerTests
     End Sub
 
     <Test>
+    Public Sub PostsADottedVersionAsItIsWritten()
+        UseSite(SampleSite)
+        File.WriteAllText(PublicFolder & "/version.ini", "[VersionInfo]" & vbCrLf & "CurrentVersion=14.2.0" & vbCrLf)
+        Dim posted As New StringWriter
+        Using New LogService(ServicePrefix, posted) With {.ResponseCode = 2}
+            Assert.AreEqual(2, Logger.SOPLogData())
+        End Using
+        Assert.AreEqual("14.2.0", CStr(JObject.Parse(posted.ToString())("Version")))
+    End Sub
+
+    <Test>
     Public Sub ReturnsHasErrorWhenATableIsMissingOrTheServiceFails()
         Dim posted As New StringWriter
         Using service As New LogService(ServicePrefix, posted)
