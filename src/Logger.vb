@@ -199,13 +199,13 @@ Public Class Logger
                 Dim readStream As StreamReader
                 readStream = New StreamReader(stream)
                 Dim responseData As String = readStream.ReadToEnd()
+                readStream.Close()
+                stream.Close()
+                response.Close()
                 ' If the body has no ResponseCode, the property keeps 0, which reads as
                 ' Unauthorized. A body of "null" yields Nothing, and the failure on the next
                 ' access is caught as HasError.
                 Dim respClass As SendLogDataResponseClass = JsonConvert.DeserializeObject(Of SendLogDataResponseClass)(responseData)
-                readStream.Close()
-                stream.Close()
-                response.Close()
                 Return respClass.ResponseCode
             Catch ex As Exception
                 ' Network, HTTP status and JSON errors all collapse into HasError, so callers
