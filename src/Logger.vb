@@ -258,24 +258,27 @@ Public Class Logger
             Dim connectionString As String = "Driver={Microsoft Visual FoxPro Driver};UID=;PWD=;SourceDB=" & databasePath & ";SourceType=DBF;Exclusive=No;BackgroundFetch=Yes;Collate=Machine;Null=No;Deleted=No;"
             Dim cn As Connection = New ADODB.ConnectionClass
             cn.Open(connectionString)
-            Dim cmd As New CommandClass
-            cmd.ActiveConnection = cn
-            ' Only live rows are listed; soft-deleted sites are left out.
-            cmd.CommandText = "SELECT ste_id,ste_nm FROM xsite where not deleted()"
-            Dim rs As Recordset = cmd.Execute()
-            Do Until rs.EOF = True
+            Try
+                Dim cmd As New CommandClass
+                cmd.ActiveConnection = cn
+                ' Only live rows are listed; soft-deleted sites are left out.
+                cmd.CommandText = "SELECT ste_id,ste_nm FROM xsite where not deleted()"
+                Dim rs As Recordset = cmd.Execute()
+                Do Until rs.EOF = True
 
-                ' Sites is built as "id:name" pairs joined by commas, e.g. "1:Main,2:North". Trim
-                ' removes the padding of the fixed-width DBF character fields.
-                logData.Sites &= rs.Fields("ste_id").Value.ToString.Trim & ":" & rs.Fields("ste_nm").Value.ToString.Trim & ","
-                rs.MoveNext()
-            Loop
-            If Not String.IsNullOrEmpty(logData.Sites) Then
-                logData.Sites = logData.Sites.TrimEnd(",")
-            End If
-            rs.Close()
-            cn.Close()
-            rs = Nothing
+                    ' Sites is built as "id:name" pairs joined by commas, e.g. "1:Main,2:North". Trim
+                    ' removes the padding of the fixed-width DBF character fields.
+                    logData.Sites &= rs.Fields("ste_id").Value.ToString.Trim & ":" & rs.Fields("ste_nm").Value.ToString.Trim & ","
+                    rs.MoveNext()
+                Loop
+                If Not String.IsNullOrEmpty(logData.Sites) Then
+                    logData.Sites = logData.Sites.TrimEnd(",")
+                End If
+                rs.Close()
+                rs = Nothing
+            Finally
+                cn.Close()
+            End Try
             cn = Nothing
         End Sub
 
@@ -285,15 +288,18 @@ Public Class Logger
             Dim connectionString As String = "Driver={Microsoft Visual FoxPro Driver};UID=;PWD=;SourceDB=" & databasePath & ";SourceType=DBF;Exclusive=No;BackgroundFetch=Yes;Collate=Machine;Null=No;Deleted=No;"
             Dim cn As Connection = New ADODB.ConnectionClass
             cn.Open(connectionString)
-            Dim cmd As New CommandClass
-            cmd.ActiveConnection = cn
-            cmd.CommandText = "SELECT count(*) AS RecordCount FROM xdoc where deleted()"
-            Dim rs As Recordset = cmd.Execute()
-            ' count(*) returns one row, and the EOF guard keeps the count at 0 if none comes back.
-            If Not rs.EOF = True Then logData.DeletedDocCount = CInt(rs.Fields("RecordCount").Value)
-            rs.Close()
-            cn.Close()
-            rs = Nothing
+            Try
+                Dim cmd As New CommandClass
+                cmd.ActiveConnection = cn
+                cmd.CommandText = "SELECT count(*) AS RecordCount FROM xdoc where deleted()"
+                Dim rs As Recordset = cmd.Execute()
+                ' count(*) returns one row, and the EOF guard keeps the count at 0 if none comes back.
+                If Not rs.EOF = True Then logData.DeletedDocCount = CInt(rs.Fields("RecordCount").Value)
+                rs.Close()
+                rs = Nothing
+            Finally
+                cn.Close()
+            End Try
             cn = Nothing
         End Sub
 
@@ -301,14 +307,17 @@ Public Class Logger
             Dim connectionString As String = "Driver={Microsoft Visual FoxPro Driver};UID=;PWD=;SourceDB=" & databasePath & ";SourceType=DBF;Exclusive=No;BackgroundFetch=Yes;Collate=Machine;Null=No;Deleted=No;"
             Dim cn As Connection = New ADODB.ConnectionClass
             cn.Open(connectionString)
-            Dim cmd As New CommandClass
-            cmd.ActiveConnection = cn
-            cmd.CommandText = "SELECT count(*) AS RecordCount FROM xdoc where not deleted()"
-            Dim rs As Recordset = cmd.Execute()
-            If Not rs.EOF = True Then logData.ActiveDocCount = CInt(rs.Fields("RecordCount").Value)
-            rs.Close()
-            cn.Close()
-            rs = Nothing
+            Try
+                Dim cmd As New CommandClass
+                cmd.ActiveConnection = cn
+                cmd.CommandText = "SELECT count(*) AS RecordCount FROM xdoc where not deleted()"
+                Dim rs As Recordset = cmd.Execute()
+                If Not rs.EOF = True Then logData.ActiveDocCount = CInt(rs.Fields("RecordCount").Value)
+                rs.Close()
+                rs = Nothing
+            Finally
+                cn.Close()
+            End Try
             cn = Nothing
         End Sub
 
@@ -316,14 +325,17 @@ Public Class Logger
             Dim connectionString As String = "Driver={Microsoft Visual FoxPro Driver};UID=;PWD=;SourceDB=" & databasePath & ";SourceType=DBF;Exclusive=No;BackgroundFetch=Yes;Collate=Machine;Null=No;Deleted=No;"
             Dim cn As Connection = New ADODB.ConnectionClass
             cn.Open(connectionString)
-            Dim cmd As New CommandClass
-            cmd.ActiveConnection = cn
-            cmd.CommandText = "SELECT count(*) AS RecordCount FROM folder where not deleted()"
-            Dim rs As Recordset = cmd.Execute()
-            If Not rs.EOF = True Then logData.ActiveFolCount = CInt(rs.Fields("RecordCount").Value)
-            rs.Close()
-            cn.Close()
-            rs = Nothing
+            Try
+                Dim cmd As New CommandClass
+                cmd.ActiveConnection = cn
+                cmd.CommandText = "SELECT count(*) AS RecordCount FROM folder where not deleted()"
+                Dim rs As Recordset = cmd.Execute()
+                If Not rs.EOF = True Then logData.ActiveFolCount = CInt(rs.Fields("RecordCount").Value)
+                rs.Close()
+                rs = Nothing
+            Finally
+                cn.Close()
+            End Try
             cn = Nothing
         End Sub
 
@@ -331,14 +343,17 @@ Public Class Logger
             Dim connectionString As String = "Driver={Microsoft Visual FoxPro Driver};UID=;PWD=;SourceDB=" & databasePath & ";SourceType=DBF;Exclusive=No;BackgroundFetch=Yes;Collate=Machine;Null=No;Deleted=No;"
             Dim cn As Connection = New ADODB.ConnectionClass
             cn.Open(connectionString)
-            Dim cmd As New CommandClass
-            cmd.ActiveConnection = cn
-            cmd.CommandText = "SELECT count(*) AS RecordCount FROM folder where deleted()"
-            Dim rs As Recordset = cmd.Execute()
-            If Not rs.EOF = True Then logData.DeletedFolCount = CInt(rs.Fields("RecordCount").Value)
-            rs.Close()
-            cn.Close()
-            rs = Nothing
+            Try
+                Dim cmd As New CommandClass
+                cmd.ActiveConnection = cn
+                cmd.CommandText = "SELECT count(*) AS RecordCount FROM folder where deleted()"
+                Dim rs As Recordset = cmd.Execute()
+                If Not rs.EOF = True Then logData.DeletedFolCount = CInt(rs.Fields("RecordCount").Value)
+                rs.Close()
+                rs = Nothing
+            Finally
+                cn.Close()
+            End Try
             cn = Nothing
         End Sub
 
