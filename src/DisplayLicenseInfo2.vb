@@ -10,7 +10,7 @@ Public Class DisplayLicenseInfo2
         Me.ShowDialog
     End Sub
 
-    Private Sub DisplayLicenceInfo_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub DisplayLicenseInfo2_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Me.RichTextBox1.Text = "Your support agreement has expired." & Environment.NewLine & Environment.NewLine &
                                "A new update is available, but you will not receive this or any future updates until your support agreement is renewed." & Environment.NewLine & Environment.NewLine &
                                "Click the Continue button below to exit this message and run the application." & Environment.NewLine & Environment.NewLine &
