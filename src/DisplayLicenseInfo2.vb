@@ -41,7 +41,7 @@ Public Class DisplayLicenseInfo2
         Try
             ' Write the current time into file c:\users\public\second opinion\SAR.dat, overwriting it each time. 
             ' The hope is that if this is lost or whatever, the app wont crash out.
-            System.IO.File.WriteAllText("c:\users\public\second opinion\SAR.dat", timeOfNow)
+            System.IO.File.WriteAllText(Logger.supportAgreementFileLocation, timeOfNow)
         Catch ex As Exception
 
         End Try
