@@ -358,7 +358,7 @@ Public Class Logger
         End Sub
 
         Private Sub SetSettingsINIPathVars()
-            progDir = SetProgFileDirectoryVars()
+            progDir = GetProgFileDirectory()
             userPublicSecondOpinionDir = "c:\users\public\second opinion\"
             settingsINIPath = Path.Combine(userPublicSecondOpinionDir, "settings.ini")
             ' The public folder is checked first, then the program folder. An empty result leaves
@@ -371,7 +371,7 @@ Public Class Logger
             End If
         End Sub
 
-        Private Function SetProgFileDirectoryVars() As String
+        Private Function GetProgFileDirectory() As String
             ' In a 32-bit process on 64-bit Windows, ProgramFiles resolves to the x86 folder.
             Dim rv As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles), "Second Opinion")
             Return rv
