@@ -250,8 +250,7 @@ Public Class Logger
         End Sub
 
         Private Sub GetOSVersion(ByRef logData As LogData)
-            Dim osVer As Version = Environment.OSVersion.Version
-            logData.OSVersion = osVer.ToString
+            logData.OSVersion = Environment.OSVersion.Version.ToString
         End Sub
 
         Private Sub GetSiteInfoFromXSiteTable(ByRef logData As LogData)
@@ -373,8 +372,7 @@ Public Class Logger
 
         Private Function GetProgFileDirectory() As String
             ' In a 32-bit process on 64-bit Windows, ProgramFiles resolves to the x86 folder.
-            Dim rv As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles), "Second Opinion")
-            Return rv
+            Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles), "Second Opinion")
         End Function
 
         Private Sub SetDatabasePathVars()
