@@ -28,9 +28,7 @@ Public Class DisplayLicenceInfo
     End Sub
 
     Private Sub btnOpenWebsite_Click(sender As Object, e As EventArgs) Handles btnOpenWebsite.Click
-        Dim hyperlink As String
-        hyperlink = "https://www.vendor.example/about/contact.html"
-        System.Diagnostics.Process.Start(hyperlink)
+        System.Diagnostics.Process.Start("https://www.vendor.example/about/contact.html")
 
     End Sub
 End Class

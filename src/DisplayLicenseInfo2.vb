@@ -48,12 +48,7 @@ Public Class DisplayLicenseInfo2
     End Sub
 
     Private Sub btnOpenWebsite_Click(sender As System.Object, e As System.EventArgs) Handles btnOpenWebsite.Click
-        'open the contact page
-        Dim strPage As String
-
-        strPage = "https://www.vendor.example/about/contact.html"
-
-        ' Launch the default browser and load the web page
-        Process.Start(strPage)
+        ' Launch the default browser and load the contact page
+        Process.Start("https://www.vendor.example/about/contact.html")
     End Sub
 End Class
