@@ -3,11 +3,10 @@ Public Class DisplayLicenseInfo2
     Public ld As Logger.instance.LogData
 
     Public Sub New(ByVal logDataResponse As Logger.ResponseCodes, ByVal logData As Logger.instance.LogData)
-        MyBase.New
-        Me.InitializeComponent
+        Me.InitializeComponent()
         Me.ldResponse = logDataResponse
         Me.ld = logData
-        Me.ShowDialog
+        Me.ShowDialog()
     End Sub
 
     Private Sub DisplayLicenseInfo2_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
